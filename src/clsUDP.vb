@@ -380,6 +380,38 @@ Partial Public Class clsUDPBroadcast
 #End Region
 
 #Region "Methoden Empfang"
+    ''' <summary>
+    ''' Receives on GroupPort, shared with other programs on that port, until ExitThread closes oUDP.
+    ''' Announce packets go into ClientList, one entry per IP; those that carry one of this PC's own
+    ''' addresses only with Prop_WithOwn.
+    ''' </summary>
+    Private Sub Listener()
+        Try
+            oUDP = New UdpClient()
+            oUDP.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
+            oUDP.Client.Bind(New IPEndPoint(IPAddress.Any, _GroupPort))
+            RaiseEvent MsgStatus("Listening on port " & _GroupPort)
+
+            If _SendByStart Then Send(New clsUDPData With {.Type = clsUDPData.eType.Request})
+
+            Dim Remote As New IPEndPoint(IPAddress.Any, 0)
+            Do
+                Dim Data As New clsUDPData(oUDP.Receive(Remote))
+                If Data.Type = clsUDPData.eType.Announce AndAlso (_WithOwn OrElse Not GetLocalIPs.Contains(Data.IP)) Then
+                    SyncLock _ClientList
+                        _ClientList.RemoveAll(AddressOf New IPMatcher(Data.IP).Match)
+                        _ClientList.Add(Data)
+                    End SyncLock
+                    RaiseEvent DataReceived(_ClientList.Count)
+                End If
+            Loop
+        Catch ex As ThreadAbortException
+        Catch ex As Exception
+            ' Closing oUDP in ExitThread ends Receive with an exception that is no failure.
+            If oUDP IsNot Nothing Then RaiseEvent MsgError(ex.ToString)
+        End Try
+    End Sub
+
     Public ReadOnly Property ClientList() As List(Of clsUDPData)
         Get
             Return _ClientList
@@ -405,6 +437,7 @@ Partial Public Class clsUDPBroadcast
         Try
             ' Failures are reported through MsgError, not thrown to the caller.
             Dim socket As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+            socket.EnableBroadcast = True
             ' Sends the full 45-byte buffer, including any bytes not set by the caller.
             socket.SendTo(Data.Data, New IPEndPoint(_GroupIP, _GroupPort))
 

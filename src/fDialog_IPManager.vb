@@ -365,12 +365,18 @@ Public Class fDialog_IPManager
 #End Region
 
 #Region "ViewSwitcher"
-    Private Sub FillTreeView_FirstHost()
+    Private Sub FillTreeView_FirstIP()
+        FillTreeView_FirstHost(True)
+    End Sub
+
+    ''' <summary>
+    ''' With bFirstIP the first (tree) column shows the IP and the second the host, sorted by IP.
+    ''' Otherwise the host comes first, and the captions are swapped here.
+    ''' </summary>
+    Private Sub FillTreeView_FirstHost(Optional ByVal bFirstIP As Boolean = False)
         Try
-            ' In host view the first (tree) column shows the host and the second shows the IP, so
-            ' the captions are swapped here.
-            Column_Tree_IP.Text = sLangString_HostName
-            Column_Tree_Name.Text = sLangString_IP
+            Column_Tree_IP.Text = If(bFirstIP, sLangString_IP, sLangString_HostName)
+            Column_Tree_Name.Text = If(bFirstIP, sLangString_HostName, sLangString_IP)
             Column_Tree_User.Text = sLangString_User
 
             With tlvIP
@@ -388,9 +394,9 @@ Public Class fDialog_IPManager
                     .SubItems.Add("")
                     tlvIP.Nodes.Add(Node)
 
-                    Dim tmp As WinControls.ListView.TreeListNode = .Nodes.Add("", -1, -1)
+                    Dim tmp As WinControls.ListView.TreeListNode = .Nodes.Add(If(bFirstIP, "192.168.1.100", ""), -1, -1)
                     With tmp
-                        .SubItems.Add("192.168.1.100")
+                        .SubItems.Add(If(bFirstIP, "", "192.168.1.100"))
                         .SubItems.Add("root")
                         Dim tmpData As New clsIPData
                         ' The Tag is set only if SetAll accepts the record. Otherwise the entry
@@ -417,13 +423,13 @@ Public Class fDialog_IPManager
                     .SelectedImageIndex = .ImageIndex
 
 
-                    colIPsUsed.Sort(New HostComparer)
+                    colIPsUsed.Sort(If(bFirstIP, CType(New IPComparer, IComparer(Of clsIPData)), New HostComparer))
                     Dim tmpData As clsIPData
 
                     For Each tmpData In colIPsUsed
 
-                        With .Nodes.Add(tmpData.Host, -1, -1)
-                            .SubItems.Add(tmpData.IP)
+                        With .Nodes.Add(If(bFirstIP, tmpData.IP, tmpData.Host), -1, -1)
+                            .SubItems.Add(If(bFirstIP, tmpData.Host, tmpData.IP))
                             .SubItems.Add(tmpData.User)
                             ' The non-root colour is what SelectIPItem saves and NodeSetLastColor
                             ' later restores.

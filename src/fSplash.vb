@@ -226,6 +226,7 @@ Public Class fSplash
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub tmClose_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmClose.Tick
+        cmdClose_Click(cmdClose, New System.EventArgs())
     End Sub
 
 End Class

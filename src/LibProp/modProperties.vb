@@ -174,6 +174,17 @@ Public Module modProperties
 		End Try
 	End Sub
 	
+	''' <summary>
+	''' Writes colIPsUsed to the file LoadIPList reads, one GetAll line per entry, as UTF-8.
+	''' </summary>
+	Public Sub SaveIPList()
+		Try
+			System.IO.File.WriteAllLines(App.Path & s_FileIPList, l_colIPsUsed.Select(Function(oData) oData.GetAll), System.Text.Encoding.UTF8)
+		Catch ex As Exception
+			Call WriteError(ex, "", True)
+		End Try
+	End Sub
+	
 	'-- Properties for Watch Engine:
 	Public Property Watch_RgUserName() As String
 		Get
