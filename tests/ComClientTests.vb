@@ -21,12 +21,12 @@ Public Class ComClientTests
     <Fact>
     Public Sub BringToFrontReachesTheOtherClientAndOddLinesAreDropped()
         Dim Hub As Process = Nothing, A As clsComClient = Nothing, B As clsComClient = Nothing
-        Dim GotA As New ConcurrentQueue(Of clsComData), GotB As New ConcurrentQueue(Of clsComData)
+        Dim GotA As New ConcurrentQueue(Of clsComData), GotB As New ConcurrentQueue(Of clsComData), StatusB As New ConcurrentQueue(Of eStatus)
         Try
             Hub = StartHub()
             A = Client(eSender.Config, GotA)
             Assert.True(WaitFor(Function() A.Connected))
-            B = Client(eSender.Online, GotB)
+            B = Client(eSender.Online, GotB, StatusB)
             Assert.True(WaitFor(Function() GotA.Any(Function(m) m.Cmd = eCmd.SetType AndAlso m.Sender = eSender.Online)))
             A.Send(New clsComData With {.Cmd = eCmd.BringToFront, .Sender = eSender.Config, .AppIDORInfo = "app", .IP = "127.0.0.5", .ConfigFile = "c.cfg", .ConfigName = "main"})
             Assert.True(WaitFor(Function() GotB.Count = 1))
@@ -43,10 +43,13 @@ Public Class ComClientTests
             End Using
             Assert.Equal({"main", ""}, GotB.Select(Function(m) m.ConfigName))
             Assert.Equal("ok", GotB.Last.AppIDORInfo)
+            Hub.Kill()
+            Assert.True(WaitFor(Function() StatusB.Contains(eStatus.Disconnected)))
+            Assert.False(B.Connected)
         Finally
             If A IsNot Nothing Then A.ExitThread()
             If B IsNot Nothing Then B.ExitThread()
-            If Hub IsNot Nothing Then Hub.Kill() : Hub.WaitForExit()
+            If Hub IsNot Nothing AndAlso Not Hub.HasExited Then Hub.Kill() : Hub.WaitForExit()
         End Try
     End Sub
 
@@ -66,7 +69,7 @@ Public Class ComClientTests
         Finally
             If A IsNot Nothing Then A.ExitThread()
             If B IsNot Nothing Then B.ExitThread()
-            If Hub IsNot Nothing Then Hub.Kill() : Hub.WaitForExit()
+            If Hub IsNot Nothing AndAlso Not Hub.HasExited Then Hub.Kill() : Hub.WaitForExit()
         End Try
     End Sub
 End Class

@@ -87,6 +87,8 @@ Public Class clsComClient
         Try
             Dim sr As New StreamReader(Client.GetStream())
             line = sr.ReadLine()
+            ' No line at all means the server closed the connection.
+            If line Is Nothing Then Throw New EndOfStreamException()
             arrData = Split(line, "|")
             ' Lines with a field count other than eData.COUNT, or with a non-numeric Cmd/Sender,
             ' are dropped silently.
