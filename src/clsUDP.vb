@@ -406,8 +406,10 @@ Partial Public Class clsUDPBroadcast
                 End If
             Loop
         Catch ex As ThreadAbortException
+        Catch ex As SocketException When ex.SocketErrorCode = SocketError.Interrupted
         Catch ex As Exception
-            ' Closing oUDP in ExitThread ends Receive with an exception that is no failure.
+            ' Closing oUDP in ExitThread ends Receive with an exception that is no failure:
+            ' Interrupted while Receive waits, any other once oUDP is Nothing.
             If oUDP IsNot Nothing Then RaiseEvent MsgError(ex.ToString)
         End Try
     End Sub
