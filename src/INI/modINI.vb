@@ -300,6 +300,7 @@ Public Module modINI
                     Else
                         sb.Append(vbLf)
                     End If
+                    bNewLine = False
                     sb.Append("[")
                     sb.Append(Data(c).Section)
                     sb.Append("]")

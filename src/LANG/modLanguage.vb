@@ -61,12 +61,11 @@ Public Module modLanguage
                         .Tag = alang(0).ID
                         .Text = alang(0).Name
                     End With
-                    For A = 1 To UBound(alang)
+                    For A = 0 To UBound(alang)
                         With CType(.DropDownItems(A), ToolStripMenuItem)
                             .Visible = True
                             .Tag = alang(A).ID
                             .Text = alang(A).Name
-                            ' Only items 1 and up are compared with the saved ID.
                             If alang(A).ID = LangActiveID Then
                                 b_ok = True
                                 .Checked = True
