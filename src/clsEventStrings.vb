@@ -78,7 +78,7 @@ Public Class clsEventStrings
                 Dim sTemp As String
                 sTemp = EventsCardList.Find(AddressOf FindID)
                 If sTemp <> "" Then
-                    Return Replace(sTemp, sFindID, "")
+                    Return Replace(sTemp, sFindID, "", Compare:=CompareMethod.Text)
                 End If
             End If
         Catch ex As Exception
@@ -94,7 +94,7 @@ Public Class clsEventStrings
                 Dim sTemp As String
                 sTemp = EventsUserList.Find(AddressOf FindID)
                 If sTemp <> "" Then
-                    Return Replace(sTemp, sFindID, "")
+                    Return Replace(sTemp, sFindID, "", Compare:=CompareMethod.Text)
                 End If
             End If
         Catch ex As Exception
