@@ -18,6 +18,13 @@ Public Class ComClientTests
         Return c
     End Function
 
+    Private Shared Sub Halt(ByVal Hub As Process, ParamArray Clients() As clsComClient)
+        For Each c As clsComClient In Clients
+            If c IsNot Nothing Then c.ExitThread()
+        Next
+        If Hub IsNot Nothing AndAlso Not Hub.HasExited Then Hub.Kill() : Hub.WaitForExit()
+    End Sub
+
     <Fact>
     Public Sub BringToFrontReachesTheOtherClientAndOddLinesAreDropped()
         Dim Hub As Process = Nothing, A As clsComClient = Nothing, B As clsComClient = Nothing
@@ -47,9 +54,7 @@ Public Class ComClientTests
             Assert.True(WaitFor(Function() StatusB.Contains(eStatus.Disconnected)))
             Assert.False(B.Connected)
         Finally
-            If A IsNot Nothing Then A.ExitThread()
-            If B IsNot Nothing Then B.ExitThread()
-            If Hub IsNot Nothing AndAlso Not Hub.HasExited Then Hub.Kill() : Hub.WaitForExit()
+            Halt(Hub, A, B)
         End Try
     End Sub
 
@@ -67,9 +72,7 @@ Public Class ComClientTests
             B = Client(eSender.Tracing, GotB)
             Assert.True(WaitFor(Function() GotB.Any(Function(m) m.AppIDORInfo = "late"), 8000))
         Finally
-            If A IsNot Nothing Then A.ExitThread()
-            If B IsNot Nothing Then B.ExitThread()
-            If Hub IsNot Nothing AndAlso Not Hub.HasExited Then Hub.Kill() : Hub.WaitForExit()
+            Halt(Hub, A, B)
         End Try
     End Sub
 End Class
