@@ -39,12 +39,12 @@ Public Class fMain
     End Sub
 
     Private Sub fMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The splash writes its version line with the library's strings, so they load first.
+        modLanguage.Init(mnuLanguage)
+        LibProp.Language()
         SplashScreen.Show()
         Dim oLib As New clsLib
         oLib.Init_ProgressBar(SplashScreen.StatusBar_ProgressBar, SplashScreen.StatusBar)
-        SplashScreen.RefreshSplash("Languages")
-        modLanguage.Init(mnuLanguage)
-        LibProp.Language()
         SplashScreen.RefreshSplash("IP list")
         LoadIPList(colIPsUsed)
         SplashScreen.RefreshSplash("Ready")

@@ -276,7 +276,7 @@ Public Class clsScreen
                     Else
                         'sonst nur falls zu groß kleiner machen
                         If .Width > cscreen.WorkingArea.Width Then .Width = cscreen.WorkingArea.Width
-                        If .Top + .Height > cscreen.WorkingArea.Height Then .Height = cscreen.WorkingArea.Height
+                        If .Height > cscreen.WorkingArea.Height Then .Height = cscreen.WorkingArea.Height
                     End If
 
                     ' Keeps the top-left corner inside the target working area even when the form

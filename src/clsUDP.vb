@@ -426,9 +426,13 @@ Partial Public Class clsUDPBroadcast
         End Set
     End Property
 
+    ''' <summary>
+    ''' The Request goes out once the listener is bound, also when this is set after the bind.
+    ''' </summary>
     Public WriteOnly Property Prop_SendByStart() As Boolean
         Set(ByVal value As Boolean)
             _SendByStart = value
+            If value AndAlso oUDP IsNot Nothing AndAlso oUDP.Client.IsBound Then Send(New clsUDPData With {.Type = clsUDPData.eType.Request})
         End Set
     End Property
 #End Region

@@ -50,7 +50,8 @@ Public Class fBrowser
             _FileName = IO.Path.GetFileNameWithoutExtension(sFile) & "_" & Format(Now, "yyyyMMdd_HHmmss") & IO.Path.GetExtension(sFile)
 
             WebBrowser1.Url = New System.Uri(sFile)
-            _Text = WebBrowser1.DocumentText
+            ' The page loads later, so Copy takes its text from the file itself.
+            _Text = IO.File.ReadAllText(sFile)
 
             ' ShowDialog blocks until the window closes. Show returns at once.
             If bOpenAsDialog Then

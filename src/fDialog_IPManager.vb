@@ -220,21 +220,21 @@ Public Class fDialog_IPManager
     Private Sub tlvIP_AfterSelect(ByVal sender As System.Object, ByVal e As WinControls.ListView.EventArgClasses.ContainerListViewEventArgs) Handles tlvIP.AfterSelect
         Try
             With _Data
-                If tlvIP.SelectedItems.Count > 0 Then
-                    Dim Data As clsIPData = CType(tlvIP.SelectedItems.Item(0).Tag, clsIPData)
-                    ' Group nodes carry no Tag, so selecting one clears _Data and disables OK.
-                    ' Only the first selected item is used even though MultiSelect is on.
-                    If Not Data Is Nothing Then
-                        .IP = Data.IP
-                        .User = Data.User
-                        .Pwd = Data.Pwd
-                        .Host = Data.Host
-                    Else
-                        .IP = ""
-                        .User = ""
-                        .Pwd = ""
-                        .Host = ""
-                    End If
+                Dim Data As clsIPData = Nothing
+                If tlvIP.SelectedItems.Count > 0 Then Data = CType(tlvIP.SelectedItems.Item(0).Tag, clsIPData)
+                ' Group nodes carry no Tag, so selecting one, or nothing (as after Delete), clears
+                ' _Data and disables OK. Only the first selected item is used even though
+                ' MultiSelect is on.
+                If Not Data Is Nothing Then
+                    .IP = Data.IP
+                    .User = Data.User
+                    .Pwd = Data.Pwd
+                    .Host = Data.Host
+                Else
+                    .IP = ""
+                    .User = ""
+                    .Pwd = ""
+                    .Host = ""
                 End If
 
                 ' Three states: user and password both set, exactly one set, or neither. The same

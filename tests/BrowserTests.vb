@@ -22,5 +22,13 @@ Public Class BrowserTests
             t.Dispose()
             b.Close()
         End Try
+
+        Dim Page As String = App.Path & DataDir & "page.html"
+        IO.File.WriteAllText(Page, "<html><body><b>File</b><hr>" & vbCrLf & "<tr><td>x</td><td>y</td></tr></body></html>")
+        Dim p As New fBrowser
+        p.SetValue_AsFile(Page, False)
+        FindItem(p, "ToolbarButton_Copy").PerformClick()
+        p.Close()
+        Assert.Equal("File|" & StrDup(60, "-") & vbCrLf & "x|y|", Clipboard.GetText())
     End Sub
 End Class

@@ -59,6 +59,27 @@ Public Class ComClientTests
     End Sub
 
     <Fact>
+    Public Sub LinesThatArriveTogetherAreEachRaised()
+        Dim Server As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, HubPort + 1)
+        Dim Got As New ConcurrentQueue(Of clsComData), C As clsComClient = Nothing
+        Server.Start()
+        Try
+            C = New clsComClient(HubPort + 1, eSender.Config)
+            AddHandler C.MessageRecieved, Sub(d) Got.Enqueue(CType(d.Clone, clsComData))
+            Assert.True(WaitFor(AddressOf Server.Pending))
+            Using Conn As Net.Sockets.TcpClient = Server.AcceptTcpClient()
+                Dim Lines As Byte() = Text.Encoding.ASCII.GetBytes("2|3|one|||" & vbLf & "2|3|two|||" & vbLf & "2|3|three|||" & vbLf)
+                Conn.GetStream().Write(Lines, 0, Lines.Length)
+                Assert.True(WaitFor(Function() Got.Count = 3))
+            End Using
+            Assert.Equal({"one", "two", "three"}, Got.Select(Function(m) m.AppIDORInfo))
+        Finally
+            Halt(Nothing, C)
+            Server.Stop()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub WithoutServerStatusIsCanNotConnectAndTheMessageWaits()
         Dim Status As New ConcurrentQueue(Of eStatus), GotB As New ConcurrentQueue(Of clsComData)
         Dim Hub As Process = Nothing, A As clsComClient = Nothing, B As clsComClient = Nothing

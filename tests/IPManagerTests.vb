@@ -41,12 +41,16 @@ Public Class IPManagerTests
     <Fact>
     Public Sub DeletingAndOkRemovesTheEntryFromTheFile()
         DialogShowIP = False
+        Dim OkAfterDelete As Boolean
         ShowModal(IPManager, Sub(f)
                                  Entries(f).First(Function(n) n.Text = "alpha").Selected = True
                                  FindItem(f, "ToolBarButton_Delete").PerformClick()
                                  Assert.DoesNotContain(Entries(f), Function(n) n.Text = "alpha")
-                                 FindItem(f, "ToolBarButton_OK").PerformClick()
+                                 OkAfterDelete = FindItem(f, "ToolBarButton_OK").Enabled
+                                 Pick(f, "beta")
                              End Sub)
+        Assert.False(OkAfterDelete)
+        Assert.Equal("beta", ReturnIPData.Host)
         Dim Lines As String() = IO.File.ReadAllLines(ListFile)
         Assert.Equal(3, Lines.Length)
         Assert.DoesNotContain(Lines, Function(l) l.Contains("|alpha|"))

@@ -43,6 +43,9 @@ Public Class ScreenTests
             f.Bounds = New Rectangle(wa.Left + wa.Width - 100, wa.Top + 10, 300, 200)
             modScreen.Screen_AllToPrimary()
             Assert.Equal(New Point(wa.Left + wa.Width - 300, wa.Top + 10), f.Location)
+            f.Bounds = New Rectangle(wa.Left + 10, wa.Top + wa.Height - 100, 300, 200)
+            modScreen.Screen_AllToPrimary()
+            Assert.Equal(New Rectangle(wa.Left + 10, wa.Top + wa.Height - 200, 300, 200), f.Bounds)
 
             s.NewScreen_Center(s.PrimaryName)
             Assert.Equal(New Point(wa.Left + (wa.Width - 300) \ 2, wa.Top + (wa.Height - 200) \ 2), f.Location)

@@ -82,6 +82,20 @@ Public Class UDPTests
     End Sub
 
     <Fact>
+    Public Sub SendByStartSetAfterTheBindStillAsks()
+        Dim U As New clsUDPBroadcast(Group, 47103)
+        Dim Devices As New List(Of Process)
+        Try
+            Devices.Add(StartDevice(47103, "127.0.0.13", "gamma", "00:1A:2B:3C:4D:0C"))
+            Announce(U)
+            U.Prop_SendByStart = True
+            Assert.True(WaitFor(Function() Snap(U).Any(Function(d) d.IP = "127.0.0.13")))
+        Finally
+            Halt(Devices, U)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ShortPacketIsADTAWithEightHostBytes()
         Dim Full As New clsUDPData With {.HostName = "sixteen-chars-ok", .IP = "127.0.0.5"}
         Dim p As New clsUDPData(Full.Data.Take(36).ToArray)

@@ -16,6 +16,7 @@ Public Class clsComClient
     Private cThread As Thread
     Private Client As TcpClient
     Private sWriter As StreamWriter
+    Private sReader As StreamReader
     Private cData As New clsComData
     Private SendBuffer As clsComData
     Private _Port As Integer
@@ -54,10 +55,11 @@ Public Class clsComClient
                 If Client Is Nothing Then
                     Client = New TcpClient("localhost", _Port)
                     Dim ns As NetworkStream = Client.GetStream()
+                    sReader = New StreamReader(ns)
                     Dim buffer(0) As Byte
                     buffer(0) = 0
                     ' A zero-length read completes when data arrives or the connection closes.
-                    ' Read then takes a whole line.
+                    ' Read then takes the lines one by one until the connection ends.
                     ns.BeginRead(buffer, 0, 0, AddressOf Read, Nothing)
                     _Connected = True
                     sData = New clsComData
@@ -83,35 +85,32 @@ Public Class clsComClient
     Private Sub Read(ByVal ar As IAsyncResult)
         Dim line As String
         Dim arrData() As String
-        Dim ns As NetworkStream
         Try
-            Dim sr As New StreamReader(Client.GetStream())
-            line = sr.ReadLine()
-            ' No line at all means the server closed the connection.
-            If line Is Nothing Then Throw New EndOfStreamException()
-            arrData = Split(line, "|")
-            ' Lines with a field count other than eData.COUNT, or with a non-numeric Cmd/Sender,
-            ' are dropped silently.
-            If (arrData.Length = clsComData.eData.COUNT) Then
-                If IsNumeric(arrData(clsComData.eData.Cmd)) And IsNumeric(arrData(clsComData.eData.Sender)) Then
-                    ' The same cData instance is refilled for every message, so handlers that keep
-                    ' it must Clone it.
-                    With cData
-                        .Cmd = arrData(clsComData.eData.Cmd)
-                        .Sender = arrData(clsComData.eData.Sender)
-                        .AppIDORInfo = arrData(clsComData.eData.AppIDORInfo)
-                        .IP = arrData(clsComData.eData.IP)
-                        .ConfigFile = arrData(clsComData.eData.ConfigFile)
-                        .ConfigName = arrData(clsComData.eData.ConfigName)
-                    End With
-                    RaiseEvent MessageRecieved(cData)
+            ' The one reader of this connection keeps lines that arrive together, and ReadLine
+            ' waits for the next line.
+            Do
+                line = sReader.ReadLine()
+                ' No line at all means the server closed the connection.
+                If line Is Nothing Then Throw New EndOfStreamException()
+                arrData = Split(line, "|")
+                ' Lines with a field count other than eData.COUNT, or with a non-numeric Cmd/Sender,
+                ' are dropped silently.
+                If (arrData.Length = clsComData.eData.COUNT) Then
+                    If IsNumeric(arrData(clsComData.eData.Cmd)) And IsNumeric(arrData(clsComData.eData.Sender)) Then
+                        ' The same cData instance is refilled for every message, so handlers that keep
+                        ' it must Clone it.
+                        With cData
+                            .Cmd = arrData(clsComData.eData.Cmd)
+                            .Sender = arrData(clsComData.eData.Sender)
+                            .AppIDORInfo = arrData(clsComData.eData.AppIDORInfo)
+                            .IP = arrData(clsComData.eData.IP)
+                            .ConfigFile = arrData(clsComData.eData.ConfigFile)
+                            .ConfigName = arrData(clsComData.eData.ConfigName)
+                        End With
+                        RaiseEvent MessageRecieved(cData)
+                    End If
                 End If
-            End If
-            ns = Client.GetStream()
-            Dim buffer(0) As Byte
-            buffer(0) = 0
-            ' Re-arms the notification. After an exception, no further read is started.
-            ns.BeginRead(buffer, 0, 0, AddressOf Read, Nothing)
+            Loop
         Catch
             _Connected = False
             RaiseEvent StatusMessage(clsComData.eStatus.Disconnected)
