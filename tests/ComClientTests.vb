@@ -11,8 +11,8 @@ Public Class ComClientTests
         Return Hub
     End Function
 
-    Private Shared Function Client(ByVal Sender As eSender, ByVal Got As ConcurrentQueue(Of clsComData), Optional ByVal Status As ConcurrentQueue(Of eStatus) = Nothing) As clsComClient
-        Dim c As New clsComClient(HubPort, Sender)
+    Private Shared Function Client(ByVal Sender As eSender, ByVal Got As ConcurrentQueue(Of clsComData), Optional ByVal Status As ConcurrentQueue(Of eStatus) = Nothing, Optional ByVal Port As Integer = HubPort) As clsComClient
+        Dim c As New clsComClient(Port, Sender)
         AddHandler c.MessageRecieved, Sub(d) Got.Enqueue(CType(d.Clone, clsComData))
         If Status IsNot Nothing Then AddHandler c.StatusMessage, Sub(s) Status.Enqueue(s)
         Return c
@@ -64,8 +64,7 @@ Public Class ComClientTests
         Dim Got As New ConcurrentQueue(Of clsComData), C As clsComClient = Nothing
         Server.Start()
         Try
-            C = New clsComClient(HubPort + 1, eSender.Config)
-            AddHandler C.MessageRecieved, Sub(d) Got.Enqueue(CType(d.Clone, clsComData))
+            C = Client(eSender.Config, Got, Port:=HubPort + 1)
             Assert.True(WaitFor(AddressOf Server.Pending))
             Using Conn As Net.Sockets.TcpClient = Server.AcceptTcpClient()
                 Dim Lines As Byte() = Text.Encoding.ASCII.GetBytes("2|3|one|||" & vbLf & "2|3|two|||" & vbLf & "2|3|three|||" & vbLf)
