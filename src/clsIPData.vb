@@ -22,8 +22,8 @@ Public Class clsIPData
 
     ''' <summary>
     ''' Returns False and leaves the fields untouched when Value has no "|" or fewer than four
-    ''' parts. Parts beyond the fourth are appended to Pwd without the separator, so "a|b|c|p|q"
-    ''' gives Pwd "pq". Value must not be Nothing.
+    ''' parts. Parts beyond the fourth are appended to Pwd with the separator, so "a|b|c|p|q"
+    ''' gives Pwd "p|q". Value must not be Nothing.
     ''' </summary>
     Public Function SetAll(ByVal Value As String) As Boolean
         Dim Data() As String
@@ -43,7 +43,7 @@ Public Class clsIPData
 
                 If Data.Length > 4 Then
                     For i = 4 To UBound(Data)
-                        _Pwd = _Pwd & Data(i)
+                        _Pwd = _Pwd & "|" & Data(i)
                     Next
                 End If
 

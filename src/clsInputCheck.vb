@@ -330,8 +330,8 @@ Public Class clsInputCheck
                     End If
                 Next
             End If
-            ' A result of zero or below leaves Data.SelectionStart at the original Pos.
-            If Pos - KeyP > 0 Then
+            ' A result below zero leaves Data.SelectionStart at the original Pos.
+            If Pos - KeyP >= 0 Then
                 Data.SelectionStart = Pos - KeyP
             End If
 

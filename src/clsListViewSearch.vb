@@ -72,8 +72,10 @@ Public Class clsListViewSearch
                     ' and the third byte decides whether the line is hidden.
                     If Not (sP.StartsWith("TR|10|", mCompareMethod) Or sP.StartsWith("TR|15|", mCompareMethod)) Then Continue For
                     Dim sT() As String = Split(sP, "|")
+                    ' A line without a fifth field, or without bytes in it, is not checked.
+                    If UBound(sT) < 4 Then Continue For
                     Dim bP() As Byte = CONVRT.modConverts.GetStringAsByteArray(sT(4).Trim)
-                    If UBound(bP) >= 2 AndAlso bP(2) = &HF Then
+                    If bP IsNot Nothing AndAlso UBound(bP) >= 2 AndAlso bP(2) = &HF Then
                         Compare_History = False
                     End If
 
@@ -81,10 +83,11 @@ Public Class clsListViewSearch
 
                     If Not (sP.StartsWith("TR|10|", mCompareMethod) Or sP.StartsWith("TR|15|", mCompareMethod)) Then Continue For
                     Dim sT() As String = Split(sP, "|")
+                    If UBound(sT) < 4 Then Continue For
                     Dim bP() As Byte = CONVRT.modConverts.GetStringAsByteArray(sT(4).Trim)
                     ' VB And binds tighter than Or, so this reads (byte5 = &H20 And byte6 = &H0)
                     ' Or byte7 = &H21. The bound check requires at least eight bytes.
-                    If UBound(bP) >= 7 AndAlso (bP(5) = &H20 And bP(6) = &H0 Or bP(7) = &H21) Then
+                    If bP IsNot Nothing AndAlso UBound(bP) >= 7 AndAlso (bP(5) = &H20 And bP(6) = &H0 Or bP(7) = &H21) Then
                         Compare_History = False
                     End If
 

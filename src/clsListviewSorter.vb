@@ -49,7 +49,7 @@ Public Class clsListviewSorter : Implements IComparer
             ' Both values must be numeric, or both must be dates, to compare by value. Otherwise
             ' they compare as culture-aware text.
             If IsNumeric(NewText_x) And IsNumeric(NewText_y) Then
-                Return Val(NewText_x).CompareTo(Val(NewText_y))
+                Return CDbl(NewText_x).CompareTo(CDbl(NewText_y))
             ElseIf IsDate(NewText_x) And IsDate(NewText_y) Then
                 Return Date.Parse(NewText_x).CompareTo(Date.Parse(NewText_y))
             Else
@@ -60,7 +60,7 @@ Public Class clsListviewSorter : Implements IComparer
         Else
             ' Descending order swaps the arguments instead of negating the result.
             If IsNumeric(NewText_x) And IsNumeric(NewText_y) Then
-                Return Val(NewText_y).CompareTo(Val(NewText_x))
+                Return CDbl(NewText_y).CompareTo(CDbl(NewText_x))
             ElseIf IsDate(NewText_x) And IsDate(NewText_y) Then
                 Return Date.Parse(NewText_y).CompareTo(Date.Parse(NewText_x))
             Else

@@ -270,7 +270,7 @@ Public Class clsScreen
                         If .Left + .Width = cData.WorkLeft + cData.WorkWidth Then
                             tmpX = cscreen.WorkingArea.Width - .Width
                         End If
-                        If .Top + .Height = cData.WorkHeight Then
+                        If .Top + .Height = cData.WorkTop + cData.WorkHeight Then
                             tmpY = cscreen.WorkingArea.Height - .Height
                         End If
                     Else

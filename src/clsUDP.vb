@@ -442,10 +442,11 @@ Partial Public Class clsUDPBroadcast
     Public Sub Send(ByVal Data As clsUDPData)
         Try
             ' Failures are reported through MsgError, not thrown to the caller.
-            Dim socket As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
-            socket.EnableBroadcast = True
-            ' Sends the full 45-byte buffer, including any bytes not set by the caller.
-            socket.SendTo(Data.Data, New IPEndPoint(_GroupIP, _GroupPort))
+            Using socket As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+                socket.EnableBroadcast = True
+                ' Sends the full 45-byte buffer, including any bytes not set by the caller.
+                socket.SendTo(Data.Data, New IPEndPoint(_GroupIP, _GroupPort))
+            End Using
 
             RaiseEvent MsgStatus("Send data!")
         Catch ex As Exception

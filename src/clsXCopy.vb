@@ -9,16 +9,18 @@ Public Class clsXCopy
     End Enum
 
     ''' <summary>
-    ''' Never cleared, so each call returns entries from earlier calls on the same instance as well.
+    ''' Started anew by each CopyRecursive call, so a call returns only its own entries.
     ''' </summary>
     Private Report As New List(Of CopyReport)
     Public Event Update(ByVal Report As CopyReport)
 
     Public Function CopyRecursive(ByVal SourcePath As String, ByVal DestinationPath As String) As List(Of CopyReport)
+        Report = New List(Of CopyReport)
         Return CopyRecursiveMethode(SourcePath, DestinationPath, CopyMode.OverwritesAll)
     End Function
 
     Public Function CopyRecursive(ByVal SourcePath As String, ByVal DestinationPath As String, ByVal Mode As CopyMode) As List(Of CopyReport)
+        Report = New List(Of CopyReport)
         Return CopyRecursiveMethode(SourcePath, DestinationPath, Mode)
     End Function
 

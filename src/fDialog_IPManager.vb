@@ -349,13 +349,13 @@ Public Class fDialog_IPManager
     End Sub
 
     ''' <summary>
-    ''' The Delete key goes through the same path as the toolbar button.
+    ''' The Delete key goes through the same path as the toolbar button, while that is enabled.
     ''' </summary>
     Private Sub tvCPUTransfer_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tlvIP.KeyUp
         Try
             Select Case e.KeyCode
                 Case Keys.Delete
-                    ToolBarButton_Delete_Click(Nothing, Nothing)
+                    If ToolBarButton_Delete.Enabled Then ToolBarButton_Delete_Click(Nothing, Nothing)
             End Select
         Catch ex As Exception
             WriteError(ex, "", True)

@@ -59,7 +59,8 @@ Public Class fUser
     End Sub
     Private Sub fUser_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Try
-            Me.Dispose()
+            ' A modal dialog stays for its caller, who reads ReturnData after ShowDialog.
+            If Not Me.Modal Then Me.Dispose()
         Catch ex As Exception
             WriteError(ex, "", True)
         End Try

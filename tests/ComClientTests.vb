@@ -59,7 +59,7 @@ Public Class ComClientTests
     End Sub
 
     <Fact>
-    Public Sub LinesThatArriveTogetherAreEachRaised()
+    Public Sub LinesThatArriveTogetherAreEachRaisedAndAClosedConnectionIsMadeAnew()
         Dim Server As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, HubPort + 1)
         Dim Got As New ConcurrentQueue(Of clsComData), C As clsComClient = Nothing
         Server.Start()
@@ -72,6 +72,11 @@ Public Class ComClientTests
                 Assert.True(WaitFor(Function() Got.Count = 3))
             End Using
             Assert.Equal({"one", "two", "three"}, Got.Select(Function(m) m.AppIDORInfo))
+            Assert.True(WaitFor(AddressOf Server.Pending, 8000))
+            Using Conn As Net.Sockets.TcpClient = Server.AcceptTcpClient()
+                Conn.ReceiveTimeout = 5000
+                Assert.StartsWith(CInt(eCmd.SetType) & "|" & CInt(eSender.Config) & "|", New IO.StreamReader(Conn.GetStream()).ReadLine())
+            End Using
         Finally
             Halt(Nothing, C)
             Server.Stop()

@@ -28,6 +28,7 @@ Public Class CryptConvertTests
         Assert.Equal(New Byte() {1, &HAB, &HFF}, b)
         Assert.Equal("01-AB-FF", GetByteArrayASString(b))
         Assert.Null(GetStringAsByteArray("01AB"))
+        Assert.Equal(New Byte() {&HAB}, GetStringAsByteArray(GetByteArrayASString(New Byte() {&HAB})))
         Assert.Null(GetStringAsByteArray("01-XY"))
         Assert.Equal(CByte(&H1F), GetStringAsByte("1f"))
         Assert.Equal(CByte(0), GetStringAsByte("zz"))

@@ -50,6 +50,10 @@ Public Class FilesTests
         Dim s As modPaths.tFileSep = Separate(p)
         Assert.Equal({"C", "C:\data", "log.txt", "log", "txt"}, {s.Drive, s.Path, s.FileName, s.FileNameWithoutExt, s.FileExt})
         Assert.Equal("C:\data\log.txt", p)
+        For Each Case1 As String() In {New String() {"C:\logs\logs", "C:\logs", "logs", Nothing, Nothing}, New String() {"/srv/app.v2.log", "/srv", "app.v2.log", "app.v2", "log"}}
+            s = Separate(Case1(0))
+            Assert.Equal(Case1.Skip(1), {s.Path, s.FileName, s.FileNameWithoutExt, s.FileExt})
+        Next
 
         Assert.True(MakeDirectoryFromFilePath(Root & "new/deep/x.txt"))
         Assert.True(IO.Directory.Exists(Root & "new/deep"))

@@ -22,12 +22,12 @@ Public Class IPDataTests
     <Fact>
     Public Sub SetAllNeedsFourPartsAndKeysArePadded()
         Dim d As clsIPData = Rec("1.2.3.4:80|h|u|p|q")
-        Assert.Equal("pq", d.Pwd)
+        Assert.Equal("p|q", d.Pwd)
         Assert.Equal("001.002.003.004:00080|h|u", d.SortStringIP)
         Assert.Equal("h|001.002.003.004:00080|u", d.SortStringHost)
         Assert.False(d.SetAll("5.6.7.8|x|y"))
         Assert.False(d.SetAll("5.6.7.8"))
-        Assert.Equal("1.2.3.4:80|h|u|pq", d.GetAll)
+        Assert.Equal("1.2.3.4:80|h|u|p|q", d.GetAll)
     End Sub
 
     <Fact>

@@ -41,8 +41,12 @@ Public Class IPManagerTests
     <Fact>
     Public Sub DeletingAndOkRemovesTheEntryFromTheFile()
         DialogShowIP = False
-        Dim OkAfterDelete As Boolean
+        Dim OkAfterDelete As Boolean, FactoryKept As Boolean
         ShowModal(IPManager, Sub(f)
+                                 Dim tlv As TreeListView = FindControl(Of TreeListView)(f, "tlvIP")
+                                 tlv.Nodes(0).Nodes(0).Selected = True
+                                 GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tlv, {New KeyEventArgs(Keys.Delete)})
+                                 FactoryKept = tlv.Nodes(0).Nodes.Count = 1
                                  Entries(f).First(Function(n) n.Text = "alpha").Selected = True
                                  FindItem(f, "ToolBarButton_Delete").PerformClick()
                                  Assert.DoesNotContain(Entries(f), Function(n) n.Text = "alpha")
@@ -50,6 +54,7 @@ Public Class IPManagerTests
                                  Pick(f, "beta")
                              End Sub)
         Assert.False(OkAfterDelete)
+        Assert.True(FactoryKept)
         Assert.Equal("beta", ReturnIPData.Host)
         Dim Lines As String() = IO.File.ReadAllLines(ListFile)
         Assert.Equal(3, Lines.Length)

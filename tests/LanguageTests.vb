@@ -33,9 +33,13 @@ Public Class LanguageTests
 
     <Fact>
     Public Sub TransactionReadFallsBackMarksAndLogs()
+        WriteData("lang/en.lng", "ID = en", "Name = English", "$NoText", "$Dup = first", "$Dup = second")
         InitMenu("en")
         Dim Caption As String = "Caption"
-        Assert.True(TransactionBegin())
+        Using c As New MsgBoxCloser
+            Assert.True(TransactionBegin())
+            Assert.Empty(c.Texts)
+        End Using
         Assert.Equal("Caption", TransactionRead("$Nope", Caption))
         Assert.Equal("first", TransactionRead("$DUP", Caption, "x"))
         Assert.Equal("first", Caption)
@@ -63,8 +67,19 @@ Public Class LanguageTests
         Try
             Assert.Equal("Watched", FindControl(Of Label)(f, "labWatchedSys").Text)
             Assert.Equal("Protokolldruck", FindControl(Of Label)(f, "labPrinting").Text)
+            f.Close()
+            ' The saved language has no file and the fallback "de" none either: the defaults stand.
+            InitMenu("xx")
+            Using c As New MsgBoxCloser
+                LibProp.Language()
+                Assert.Single(c.Texts)
+            End Using
+            f = New fSplash
+            f.Show()
+            Assert.Equal("Überwachbare Systeme", FindControl(Of Label)(f, "labWatchedSys").Text)
         Finally
             f.Close()
+            InitMenu("en")
         End Try
     End Sub
 End Class

@@ -40,6 +40,8 @@ Public Class ListSearchTests
         Assert.False(f.Compare_History("TR|15|a|b|00-00-00-00-00-20-00-00"))
         Assert.False(f.Compare_History("TR|15|a|b|00-00-00-00-00-00-01-21"))
         Assert.True(f.Compare_History("TR|15|a|b|00-00-00-00-00-20-01-00"))
+        Assert.True(f.Compare_History("TR|10|a|b"))
+        Assert.True(f.Compare_History("TR|15|a|b|none"))
     End Sub
 
     <Fact>
@@ -60,6 +62,8 @@ Public Class ListSearchTests
     <Fact>
     Public Sub SorterOrdersByValueDateAndSection()
         Assert.Equal({"100", "10", "9"}, Sorted(New clsListviewSorter(1, SortOrder.Descending), "10", "9", "100"))
+        Dim Big As String = 1500.ToString("N0")
+        Assert.Equal({"200", Big}, Sorted(New clsListviewSorter(1, SortOrder.Ascending), Big, "200"))
         Dim d1 As String = New Date(2020, 12, 1).ToString(), d2 As String = New Date(2021, 1, 31).ToString()
         Assert.Equal({d1, d2}, Sorted(New clsListviewSorter(1, SortOrder.Ascending), d2, d1))
         Assert.Equal({"1.2", "1.99", "1.100", "a"}, Sorted(New clsListviewSorter(1, SortOrder.Ascending, True), "1.100", "a", "1.99", "1.2"))

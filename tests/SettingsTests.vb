@@ -49,15 +49,15 @@ Public Class SettingsTests
     <Fact>
     Public Sub TemplateBlockRoundTripsThroughSetAllSections()
         Dim f As String = WriteData("t.ini", "junk = 1", "<MAIN>", "# head", "[Info]", "Name = x = y", "[General]",
-                                    vbTab & "Width = 5", "  ; inner", "# between", "[Last]", "Key =", "</MAIN>", "tail = 2")
+                                    vbTab & "Width = 5", "  ; inner", "# between", "[Last]", "Key =", "# end", "</MAIN>", "tail = 2")
         Dim Data As List(Of modINI.tSections) = Nothing
         GetAll("3", f, Data, eTemplate.tmpMain)
-        Assert.Equal({"#", "Info", "General", "General", "#", "Last"}, Data.Select(Function(d) d.Section))
+        Assert.Equal({"#", "Info", "General", "General", "#", "Last", "#"}, Data.Select(Function(d) d.Section))
         Assert.Equal("x=y", Data(1).Pairs.Value)
         Assert.Equal(3, Data(2).FileID)
         SetAllSections(Data, 6, f)
         Assert.Equal("# head" & vbLf & vbLf & "[Info]" & vbLf & "  Name  = x=y" & vbLf & vbLf & "[General]" & vbLf & "  Width = 5" & vbLf &
-                     "  ; inner" & vbLf & vbLf & "# between" & vbLf & "[Last]" & vbLf & "  Key   = " & vbLf, IO.File.ReadAllText(f))
+                     "  ; inner" & vbLf & vbLf & "# between" & vbLf & "[Last]" & vbLf & "  Key   = " & vbLf & "# end" & vbLf, IO.File.ReadAllText(f))
         Dim Again As List(Of modINI.tSections) = Nothing
         GetAll("3", f, Again, eTemplate.tmpDefault)
         Assert.Equal(Data, Again)

@@ -22,6 +22,7 @@ Public Class UserTests
                                                        lv.Items(1).Selected = True
                                                        OK.PerformClick()
                                                    End Sub))
+        Assert.False(u.IsDisposed)
         Assert.Same(Data(0), u.ReturnData)
     End Sub
 End Class

@@ -59,7 +59,7 @@ Public Module modCheckFormats
                     Dim SpltData As String() = Split(Data, ".", , CompareMethod.Binary)
                     If SpltData.Length = 4 Then
                         For i As Integer = 0 To UBound(SpltData)
-                            If Not IsNumeric(SpltData(i)) Or SpltData(i).Length > 3 Then Return False
+                            If Not IsNumeric(SpltData(i)) OrElse SpltData(i).Length > 3 OrElse CInt(SpltData(i)) > 255 OrElse CInt(SpltData(i)) < 0 Then Return False
                         Next
                         Return True
                     End If

@@ -69,7 +69,7 @@ Public Module modConverts
     ''' <remarks></remarks>
     Public Function GetStringAsByteArray(ByVal Value As String) As Byte()
         Try
-            If Value.Contains("-") Then
+            If Value.Contains("-") Or Value.Length = 2 Then
                 Dim ArrString As String() = Split(Value, "-")
                 Dim ArrBytes(UBound(ArrString)) As Byte
                 For i As Integer = 0 To UBound(ArrBytes)

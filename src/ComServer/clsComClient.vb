@@ -69,10 +69,11 @@ Public Class clsComClient
                     Me.Send(sData)
                 Else
                     ' Only one unsent message is kept, and a later failed Send replaces it. It is
-                    ' retried every 2 seconds.
+                    ' retried every 2 seconds, and a failed retry keeps it for the next one.
                     If SendBuffer IsNot Nothing Then
-                        Me.Send(SendBuffer)
+                        sData = SendBuffer
                         SendBuffer = Nothing
+                        Me.Send(sData)
                     End If
                 End If
             Catch ex As System.Net.Sockets.SocketException
@@ -113,6 +114,10 @@ Public Class clsComClient
             Loop
         Catch
             _Connected = False
+            ' The worker connects anew once Client is gone.
+            Dim OldClient As TcpClient = Client
+            Client = Nothing
+            If OldClient IsNot Nothing Then OldClient.Close()
             RaiseEvent StatusMessage(clsComData.eStatus.Disconnected)
         End Try
     End Sub

@@ -162,13 +162,14 @@ Public Module modPaths
             ' Dateityp und Dateiname trennen
             If Sep.FileName.Contains(".") Then
                 sTemp = Split(Sep.FileName, ".")
-                Sep.FileNameWithoutExt = sTemp(0)
-                Sep.FileExt = sTemp(1)
+                Sep.FileExt = sTemp(UBound(sTemp))
+                Sep.FileNameWithoutExt = Microsoft.VisualBasic.Left(Sep.FileName, Len(Sep.FileName) - Len(Sep.FileExt) - 1)
 
             End If
 
-            If sFile <> "" Then
-                Sep.Path = Replace(sIn, "\" & sFile, "")
+            ' The path is what stands before the last separator, in sIn's own separators.
+            If sFile <> "" And Len(sIn) > Len(sFile) Then
+                Sep.Path = Microsoft.VisualBasic.Left(sIn, Len(sIn) - Len(sFile) - 1)
             Else
                 Sep.Path = sIn
             End If

@@ -127,6 +127,7 @@ Public Module modINI
         Catch ex As Exception
             LOGGING.modErrorLog.WriteError(ex, "", True)
         End Try
+        Return Defaults
     End Function
     Public Function GetSng(ByRef KeyList As System.Collections.Generic.List(Of tKeys), ByVal Key As String, ByVal Defaults As Single, Optional ByVal Min As Single = 0, Optional ByVal Max As Single = 0, Optional ByRef bByRangeSetDefault As Boolean = False) As Single
         Dim s As String = GetString(KeyList, Key, "")
@@ -143,6 +144,7 @@ Public Module modINI
         Catch ex As Exception
             LOGGING.modErrorLog.WriteError(ex, "", True)
         End Try
+        Return Defaults
     End Function
     Public Function GetBool(ByRef KeyList As System.Collections.Generic.List(Of tKeys), ByVal Key As String, ByVal Defaults As Boolean) As Boolean
         Dim s As String = GetString(KeyList, Key, "")
@@ -345,6 +347,8 @@ Public Module modINI
                 If sSection <> ";" And sSection <> "#" Then LastSec = sSection
                 cProgress.Count(c + 1, Data.Count, True, "Write sections", True)
             Next
+            ' A comment still held after the last entry ends the file.
+            If tmp <> "" Then sb.Append(tmp)
             cProgress.Count(-1, -1, False, "-", True)
             System.IO.File.WriteAllText(sFile, sb.ToString, System.Text.Encoding.UTF8)
         Catch ex As Exception

@@ -38,11 +38,14 @@ Public Class clsProgress
 
         e.Graphics.DrawRectangle(objPen, Progress)
         e.Graphics.FillRectangle(objBrush, Progress)
+        objPen.Dispose()
+        objBrush.Dispose()
 
 
         objBrush = New SolidBrush(Color.Black)
         ' The text is drawn after the half-transparent bar, so it stays on top of the fill.
         e.Graphics.DrawString(_ProgressText, _ProgressControl.Font, objBrush, 1, 3)
+        objBrush.Dispose()
 
     End Sub
 

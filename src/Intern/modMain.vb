@@ -40,8 +40,7 @@ Module modMain
     Public Sub Language()
         Dim STranslate As String
 
-        ' If Begin fails, every string below keeps its previous value. On the first run that value
-        ' is Nothing.
+        ' If the language file cannot be read, every string below takes its default.
         If Not LANG.modLanguage.TransactionBegin Then Exit Sub
 
 

@@ -160,7 +160,8 @@ Public Module modLanguage
                 TimeStart("")
 
                 For A = 0 To Texte.Count - 1
-                    If InStr(Texte(A).Trim, "$", CompareMethod.Binary) = 1 Then
+                    ' A key line without "=" carries no text and is passed over.
+                    If InStr(Texte(A).Trim, "$", CompareMethod.Binary) = 1 AndAlso Texte(A).Contains("=") Then
                         Dim BlockSegment As String()
                         ' "$StringStatus = Status" gives key "$StringStatus" and value "Status".
                         ' Any text after a second "=" is dropped.
@@ -187,6 +188,9 @@ Public Module modLanguage
             TransactionBegin = True
         Catch ex As Exception
             WriteError(ex, "", True)
+            ' A language file that cannot be read leaves the map empty, so every read gives its
+            ' default text.
+            TransactionBegin = True
         End Try
     End Function
 

@@ -144,7 +144,7 @@ Public Module modErrorLog
       NewException = e.Exception.InnerException
       If Not NewException Is Nothing Then
         TraceLong.Append("[INNEREXCEP] ")
-        TraceLong.AppendLine(NewException.TargetSite.ToString)
+        TraceLong.AppendLine(NewException.TargetSite?.ToString)
         TraceLong.AppendLine("[INNERSTACK]")
         TraceLong.Append(NewException.StackTrace)
       End If
@@ -302,7 +302,7 @@ Public Module modErrorLog
       If Not e1 Is Nothing Then
         TraceError.AppendLine()
         TraceError.Append("[INNEREXCEP] ")
-        TraceError.AppendLine(e1.TargetSite.ToString)
+        TraceError.AppendLine(e1.TargetSite?.ToString)
         TraceError.AppendLine("[INNERSTACK]")
         TraceError.Append(e1.StackTrace)
       End If
