@@ -162,9 +162,6 @@ Public Class clsInputCheck
     ''' SearchString(n) with ChangeString(n).
     ''' </summary>
     Private Sub Work(ByVal Typ As eInputCheck, ByRef Data As tBox)
-        Dim SearchStr() As String
-
-        Dim ChangeStr() As String
         Dim SearchString() As String
         Dim ChangeString() As String
 
@@ -180,45 +177,35 @@ Public Class clsInputCheck
             Pos = Data.SelectionStart
             KeyP = 0
 
-            Data.Text = Data.Text
-
             ' Every enum value needs a case here. Without one, SearchString stays Nothing and
             ' UBound below throws into the Catch.
             Select Case Typ
                 Case eInputCheck.kpTextNoLimitterWatch
-                    SearchStr = {"|", "%"}
-                    ChangeStr = {"", ""}
-
-                    SearchString = SearchStr
-                    ChangeString = ChangeStr
+                    SearchString = {"|", "%"}
+                    ChangeString = {"", ""}
 
                     APush = False
 
                 Case eInputCheck.kpTextNoLimitter
-                    SearchStr = {".", "|"}
-                    ChangeStr = {"", ""}
-
-                    SearchString = SearchStr
-                    ChangeString = ChangeStr
+                    SearchString = {".", "|"}
+                    ChangeString = {"", ""}
 
                     APush = False
                 Case eInputCheck.kpHostNameInp
-                    SearchStr = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9",
-                                 "a", "b", "c", "d", "e", "f", "g", "h", "i", "j", "k", "l", "m", "n", "o", "p", "q", "r", "s", "t", "u", "v", "w", "x", "y", "z",
-                                 "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z",
-                                 "_"}
-
-                    SearchString = SearchStr
+                    SearchString = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9",
+                                    "a", "b", "c", "d", "e", "f", "g", "h", "i", "j", "k", "l", "m", "n", "o", "p", "q", "r", "s", "t", "u", "v", "w", "x", "y", "z",
+                                    "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z",
+                                    "_"}
                     APush = True
 
                 Case eInputCheck.kpHostNameRepl
-                    SearchStr = {
+                    SearchString = {
                         " ", "€", "@", ">", "<", "|", "µ", ",", ";", ".", ":", "-", "#", "'",
                         "~", "+", "*", "`", "´", "}", "{", "\", "³", "²", "?", "=", "]", "[", ")", "(", "/", "&", "%", "$", "§", """", "!", "^", "°", "ß", "ä", "ö", "ü", "Ä", "Ö", "Ü"}
-                    ' Must match SearchStr in length and order, because entry n replaces entry n.
+                    ' Must match SearchString in length and order, because entry n replaces entry n.
                     ' The space becomes "_", umlauts and ß are spelled out, and everything else is
                     ' deleted.
-                    ChangeStr = {
+                    ChangeString = {
                         "_",
                         "", "", "", "", "", "", "", "", "", "",
                         "", "", "", "", "", "", "", "", "", "",
@@ -226,64 +213,50 @@ Public Class clsInputCheck
                         "", "", "", "", "", "", "", "",
                         "ss", "ae", "oe", "ue", "AE", "OE", "UE"}
 
-                    SearchString = SearchStr
-                    ChangeString = ChangeStr
-
                     APush = False
                 Case eInputCheck.kpFileName
-                    SearchStr = {
+                    SearchString = {
                         "#", ";", "\", "/", ":", "*",
                         "?", """", "<", ">", "|", "ä",
                         "ö", "ü", "Ä", "Ö", "Ü", "_", "%"}
 
-                    ' Paired by index with SearchStr. "_" and "%" become spaces, umlauts are
+                    ' Paired by index with SearchString. "_" and "%" become spaces, umlauts are
                     ' spelled out, and the rest is deleted.
-                    ChangeStr = {
+                    ChangeString = {
                         "", "", "", "", "", "",
                         "", "", "", "", "", "ae",
                         "oe", "ue", "AE", "OE", "UE", " ", " "}
 
-                    SearchString = SearchStr
-                    ChangeString = ChangeStr
-
                     APush = False
 
                 Case eInputCheck.kpFilter
-                    SearchStr = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ".", " "}
-                    SearchString = SearchStr
+                    SearchString = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ".", " "}
                     APush = True
                 Case eInputCheck.kpBits
-                    SearchStr = {"0", "1"}
-                    SearchString = SearchStr
+                    SearchString = {"0", "1"}
                     APush = True
                 Case eInputCheck.kpAdress
-                    SearchStr = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ".", ":"}
-                    SearchString = SearchStr
+                    SearchString = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ".", ":"}
                     APush = True
                 Case eInputCheck.kpNum
-                    SearchStr = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9"}
-                    SearchString = SearchStr
+                    SearchString = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9"}
                     APush = True
                 Case eInputCheck.kpHex
                     ' Uppercased before filtering, so lowercase a-f are kept as capitals and never
                     ' flagged red.
                     Data.Text = Data.Text.ToUpper
-                    SearchStr = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", "a", "b", "c", "d", "e", "f", "A", "B", "C", "D", "E", "F"}
-                    SearchString = SearchStr
+                    SearchString = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", "a", "b", "c", "d", "e", "f", "A", "B", "C", "D", "E", "F"}
                     APush = True
                 Case eInputCheck.kpPhone
-                    SearchStr = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", "#", "*"}
-                    SearchString = SearchStr
+                    SearchString = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", "#", "*"}
                     APush = True
                 Case eInputCheck.kpIP
-                    SearchStr = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ".", ":"}
-                    SearchString = SearchStr
+                    SearchString = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ".", ":"}
                     APush = True
                 Case eInputCheck.kpSQL
-                    SearchStr = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ".", "(", ")", "a", "n", "d", "o", "r",
-                                 "A", "N", "D", "O", "R",
-                                 "|", "&", " "}
-                    SearchString = SearchStr
+                    SearchString = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ".", "(", ")", "a", "n", "d", "o", "r",
+                                    "A", "N", "D", "O", "R",
+                                    "|", "&", " "}
                     APush = True
                 Case Else
 

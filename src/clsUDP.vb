@@ -508,7 +508,7 @@ Partial Public Class clsUDPBroadcast
     'Liefert alle lokalen IP-Adressen
     Public Function GetLocalIPs() As String()
         Try
-            Dim ipHost As IPHostEntry = Dns.GetHostEntry(SystemInformation.ComputerName.ToString())
+            Dim ipHost As IPHostEntry = Dns.GetHostEntry(SystemInformation.ComputerName)
             If ipHost.AddressList.Length > 0 Then
                 ' The array has one slot per address of any family, so slots for non-IPv4
                 ' addresses stay Nothing.
@@ -534,7 +534,7 @@ Partial Public Class clsUDPBroadcast
     'Liefert die 1. lokale IP-Adresse
     Private Function GetLocalIP() As String
         Try
-            Dim ipHost As IPHostEntry = Dns.GetHostEntry(SystemInformation.ComputerName.ToString())
+            Dim ipHost As IPHostEntry = Dns.GetHostEntry(SystemInformation.ComputerName)
             If ipHost.AddressList.Length > 0 Then
                 For i As Integer = 0 To ipHost.AddressList.Length - 1
                     If ipHost.AddressList(i).AddressFamily = AddressFamily.InterNetwork AndAlso ipHost.AddressList(i).ToString <> "0.0.0.0" Then

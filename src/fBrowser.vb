@@ -13,7 +13,7 @@ Public Class fBrowser
         OLECMDID_OPTICAL_ZOOM = 63
     End Enum
 
-    Private cScreen As New clsScreen(CType(Me, Form))
+    Private cScreen As New clsScreen(Me)
     Private _PathName As String
     Private _FileName As String
     Private _Text As String
@@ -164,7 +164,7 @@ Public Class fBrowser
             Dim App As Object = WebBrowser1.ActiveXInstance
             ' The slider runs 75 to 200 in steps of 25 and is passed as a zoom percentage, so 100
             ' is actual size.
-            App.ExecWB(Exec.OLECMDID_OPTICAL_ZOOM, execOpt.OLECMDEXECOPT_PROMPTUSER, TrackBar1.Value - 0, IntPtr.Zero)
+            App.ExecWB(Exec.OLECMDID_OPTICAL_ZOOM, execOpt.OLECMDEXECOPT_PROMPTUSER, TrackBar1.Value, IntPtr.Zero)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

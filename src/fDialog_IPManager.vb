@@ -153,7 +153,6 @@ Public Class fDialog_IPManager
                 End If
 
                 If IResult = MsgBoxResult.Yes Then
-                    Dim tmpDeletet As New List(Of clsIPData)
                     Dim x As Integer
 
                     ' Walks backwards so that RemoveAt does not shift entries not yet checked. An

@@ -66,8 +66,7 @@ Public Class fSplash
             ' version labels still route to its handler.
             cmdClose.Left = Me.Width
 
-            Dim tKeysList As New List(Of INI.modINI.tKeys)
-            tKeysList = MakeListOfIni(GetAllKeysFromSection("General", ""))
+            Dim tKeysList As List(Of INI.modINI.tKeys) = MakeListOfIni(GetAllKeysFromSection("General", ""))
 
             ' Anzahl der Events abrufen, Anzahl der geladenen Prozesse.
             ' Falls keine Max-Count eingetragen ist: DevCount verwenden.
@@ -175,11 +174,6 @@ Public Class fSplash
     ''' <remarks></remarks>
     Private Sub fSplashScreen_MouseMove(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         Try
-            Dim intButton As Integer = eventArgs.Button \ &H100000
-            Dim intShift As Integer = System.Windows.Forms.Control.ModifierKeys \ &H10000
-            Dim X As Single = eventArgs.X
-            Dim Y As Single = eventArgs.Y
-
             ' Switching the timer off and on again restarts its 6000 ms interval, so the about box
             ' stays open while the mouse moves over it. In loading mode it stays off.
             tmClose.Enabled = False

@@ -16,11 +16,9 @@ Public Module modConverts
         Dim myValue As New DateTime(1970, 1, 1, 0, 0, 0, 0)
         Try
             myValue = myValue.AddMilliseconds(Timestamp)
-            Dim strReturn As String = myValue.ToShortDateString & ", " & myValue.ToLongTimeString & ": " & myValue.Millisecond
-            Return strReturn
+            Return myValue.ToShortDateString & ", " & myValue.ToLongTimeString & ": " & myValue.Millisecond
         Catch ex As Exception
-            Dim strReturn As String = myValue.ToShortDateString & ", " & myValue.ToLongTimeString & ": " & myValue.Millisecond
-            Return strReturn
+            Return myValue.ToShortDateString & ", " & myValue.ToLongTimeString & ": " & myValue.Millisecond
         End Try
 
     End Function

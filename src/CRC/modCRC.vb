@@ -17,7 +17,7 @@ Public Module modCRC
             Array.Copy(aData, aCRC_Data, UBound(aData) - 1)
             Dim CRCOld As Integer = aData(UBound(aData) - 1) * 256 + aData(UBound(aData))
             Dim CRCNew As Integer = CRC16(aCRC_Data)
-            Return Not (CRCOld <> CRCNew)
+            Return CRCOld = CRCNew
         Catch ex As Exception
             WriteError(ex, "", True)
         End Try

@@ -57,7 +57,6 @@ Public Class clsComClient
                     Dim ns As NetworkStream = Client.GetStream()
                     sReader = New StreamReader(ns)
                     Dim buffer(0) As Byte
-                    buffer(0) = 0
                     ' A zero-length read completes when data arrives or the connection closes.
                     ' Read then takes the lines one by one until the connection ends.
                     ns.BeginRead(buffer, 0, 0, AddressOf Read, Nothing)
@@ -145,7 +144,6 @@ Public Class clsComClient
             sWriter.WriteLine(sb.ToString)
             sWriter.Flush()
         Catch
-            SendBuffer = New clsComData
             SendBuffer = Data
             _Connected = False
             RaiseEvent StatusMessage(clsComData.eStatus.NotConnected)

@@ -138,8 +138,6 @@ Public Module modPaths
     Public Function Separate(ByRef sIn As String) As tFileSep
 
         Dim Sep As New tFileSep
-        ' Resets every field to Nothing, so unset parts come back as Nothing.
-        Sep = Nothing
         Dim sTemp() As String
         Dim sFile As String
 

@@ -105,7 +105,7 @@ Public Module modHardware
             ' returns "".
             For i As Integer = 0 To UBound(arEntry)
                 If Name <> "" Then
-                    RetVal = CStr(0)
+                    RetVal = "0"
                     If UCase(arEntry(i).Name) = UCase(Name) Then
                         Return CStr(arEntry(i).Index)
                     End If

@@ -31,9 +31,8 @@ Public Class clsProgress
         objBrush = New SolidBrush(ProgressColor)
 
         Dim Progress As Rectangle
-        ' The clip width cancels out, so the bar width is _ProgressValue - 1 pixels.
-        Dim iW As Integer = CInt(e.ClipRectangle.Width + _ProgressValue - e.ClipRectangle.Width - 1)
-        Dim iH As Integer = CInt(e.ClipRectangle.Height - 5)
+        Dim iW As Integer = CInt(_ProgressValue - 1)
+        Dim iH As Integer = e.ClipRectangle.Height - 5
         Progress = New Rectangle(2, 2, iW, iH)
 
         e.Graphics.DrawRectangle(objPen, Progress)

@@ -38,50 +38,32 @@ Module modMain
     Public sLangTCP_Connect_Refuse As String
 
     Public Sub Language()
-        Dim STranslate As String
-
         ' If the language file cannot be read, every string below takes its default.
         If Not LANG.modLanguage.TransactionBegin Then Exit Sub
 
 
-        STranslate = "$StringVersion"
         ' The German defaults are used whenever no language file is active, which matches the "de"
         ' fallback in Init.
-        TransactionRead(STranslate, s_LangString_Version, "Version")
-        STranslate = "$MsgErrorFileOperation"
-        TransactionRead(STranslate, sLangMsg_ErrorFileOperation, "Fehler beim Dateizugriff!")
-        STranslate = "$MsgErrorCreateDirectory"
-        TransactionRead(STranslate, sLangMsg_ErrorCreateDirectory, "Fehler beim Verzeichnisanlegen!")
-        STranslate = "$MsgErrorDeleteFile"
-        TransactionRead(STranslate, sLangMsg_ErrorDeleteFile, "Fehler beim Löschen einer Datei!")
-        STranslate = "$MsgErrorDeleteDirectory"
-        TransactionRead(STranslate, sLangMsg_ErrorDeleteDirectory, "Fehler beim Verzeichnislöschen!")
-        STranslate = "$MsgErrorInfoStored"
-        TransactionRead(STranslate, sLangMsg_ErrorInfoStored, "Genauere Informationen zu diesem Fehler wurden gespeichert!")
-        STranslate = "$MsgErrorPleaseSend"
-        TransactionRead(STranslate, sLangMsg_ErrorPleaseSend, "Senden sie diese Dateien bitte zur Analyse ein!")
+        TransactionRead("$StringVersion", s_LangString_Version, "Version")
+        TransactionRead("$MsgErrorFileOperation", sLangMsg_ErrorFileOperation, "Fehler beim Dateizugriff!")
+        TransactionRead("$MsgErrorCreateDirectory", sLangMsg_ErrorCreateDirectory, "Fehler beim Verzeichnisanlegen!")
+        TransactionRead("$MsgErrorDeleteFile", sLangMsg_ErrorDeleteFile, "Fehler beim Löschen einer Datei!")
+        TransactionRead("$MsgErrorDeleteDirectory", sLangMsg_ErrorDeleteDirectory, "Fehler beim Verzeichnislöschen!")
+        TransactionRead("$MsgErrorInfoStored", sLangMsg_ErrorInfoStored, "Genauere Informationen zu diesem Fehler wurden gespeichert!")
+        TransactionRead("$MsgErrorPleaseSend", sLangMsg_ErrorPleaseSend, "Senden sie diese Dateien bitte zur Analyse ein!")
 
-        STranslate = "$MsgErrorHandling"
-        TransactionRead(STranslate, sLangMsg_ErrorHandling, "Fehlerbehandlung")
-        STranslate = "$MsgFileNotFound"
-        TransactionRead(STranslate, sLangMsg_FileNotFound, "Datei nicht gefunden!")
+        TransactionRead("$MsgErrorHandling", sLangMsg_ErrorHandling, "Fehlerbehandlung")
+        TransactionRead("$MsgFileNotFound", sLangMsg_FileNotFound, "Datei nicht gefunden!")
 
-        STranslate = "$StringStatus"
-        TransactionRead(STranslate, sLangString_Status, "Status")
-        STranslate = "$StringReg"
-        TransactionRead(STranslate, sLangString_Reg, "Registriert für:")
-        STranslate = "$StringUnReg"
-        TransactionRead(STranslate, sLangString_UnReg, "Unregistrierte Testversion")
-        STranslate = "$Printer_Print"
-        TransactionRead(STranslate, sLangString_Print, "Protokolldruck")
-        STranslate = "$StringNotification"
-        TransactionRead(STranslate, sLangString_Notification, "Benachrichtigung")
-        STranslate = "$StringObservSystems"
-        TransactionRead(STranslate, sLangString_ObservSystems, "Überwachbare Systeme")
+        TransactionRead("$StringStatus", sLangString_Status, "Status")
+        TransactionRead("$StringReg", sLangString_Reg, "Registriert für:")
+        TransactionRead("$StringUnReg", sLangString_UnReg, "Unregistrierte Testversion")
+        TransactionRead("$Printer_Print", sLangString_Print, "Protokolldruck")
+        TransactionRead("$StringNotification", sLangString_Notification, "Benachrichtigung")
+        TransactionRead("$StringObservSystems", sLangString_ObservSystems, "Überwachbare Systeme")
 
 
-        STranslate = "$TCPRefused"
-        TransactionRead(STranslate, sLangTCP_Connect_Refuse, "Verbindung abgewiesen")
+        TransactionRead("$TCPRefused", sLangTCP_Connect_Refuse, "Verbindung abgewiesen")
 
 
         TransactionEnd()
@@ -92,8 +74,7 @@ Module modMain
         ' False, debug output stays off by default.
         On Error Resume Next
 
-        Dim SKeys As New List(Of modINI.tKeys)
-        SKeys = MakeListOfIni(GetAllKeysFromSection("Constants", App.Path & LibProp.modProperties.FileConstant))
+        Dim SKeys As List(Of modINI.tKeys) = MakeListOfIni(GetAllKeysFromSection("Constants", App.Path & LibProp.modProperties.FileConstant))
         'TCP
         b_TCP_UseDNS = (GetString(SKeys, "TCPMode.DNS", "0") = "1")
         'Language

@@ -47,7 +47,6 @@ Public Module modLanguage
 
             b_ok = False
             'Language
-            lKeys = New List(Of modINI.tKeys)
             lKeys = MakeListOfIni(modINI.GetAllKeysFromSection("General", ""))
             LangActiveID = GetString(lKeys, "Language", "de")
             If LangActiveID = "" Then LangActiveID = "de"
