@@ -32,7 +32,7 @@ Public Class clsUDPData
     ''' <summary>
     ''' Upper bound 44 gives 45 bytes; the device byte at offset 44 is the last one.
     ''' </summary>
-    Private _Data(44) As Byte
+    Private _Data(ePos.SIZE) As Byte
 #End Region
 
 #Region "Enum"

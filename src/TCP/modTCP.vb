@@ -206,7 +206,7 @@ Public Module modTCP
 
         Try
             '-- calc length:
-            a = GetLongAsByteArray(Data.Length - eHead.FIRSTBYTE + 2)
+            a = GetLongAsByteArray(Data.Length - eHead.FIRSTBYTE + eHead.CRC_LEN)
             Data(eHead.Len_H) = a(1)
             Data(eHead.Len_L) = a(0)
 
