@@ -237,7 +237,7 @@ Public Class fDialog_IPManager
                 End If
 
                 ' Three states: user and password both set, exactly one set, or neither. The same
-                ' rule picks the tree image at 895.
+                ' rule picks the tree image in FillTreeView_FirstHost.
                 If Not .User = "" And Not .Pwd = "" Then
                     StatusLabel_LoginData.Text = sLangInfo_LoginDataOk
                     StatusLabel_LoginData.Image = My.Resources.bullet_key
@@ -333,8 +333,8 @@ Public Class fDialog_IPManager
                     ' Deletions are only recorded here as GetAll text. FormClosing decides whether
                     ' they are really removed from the saved list.
                     colIPsDeleted.Add(Data.GetAll)
-                    Dim dada As WinControls.ListView.TreeListNode = CType(tlvIP.SelectedItems.Item(i), WinControls.ListView.TreeListNode)
-                    dada.Remove()
+                    Dim Node As WinControls.ListView.TreeListNode = CType(tlvIP.SelectedItems.Item(i), WinControls.ListView.TreeListNode)
+                    Node.Remove()
                 Next
                 ' Called with Nothing arguments only to refresh the status labels; the handler
                 ' does not use them.

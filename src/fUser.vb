@@ -1,6 +1,5 @@
 Imports DralaNix.Lib.LibProp
 Imports DralaNix.Lib.LOGGING
-Imports DralaNix.Lib.IPC.DATA
 
 Public Class fUser
 #Region " // PROPERTIES "

@@ -30,19 +30,19 @@ Public Module modDebug
     Try
       If bTimingActive = True Then
         Dim sKey As String
-        Dim sDec As New tStamp
-        sDec.Count = 1
+        Dim tNew As New tStamp
+        tNew.Count = 1
         ' From here, GetCallingMethod returns the method that called TimeStart.
         sKey = modErrorLog.GetCallingMethod.Name & sKeyAdditional
         If colTiming.Contains(sKey) = True Then
           Dim tS As tStamp = colTiming(sKey)
           colTiming.Remove(sKey)
-          sDec.Stamp = 0.0
-          sDec.Count += tS.Count
+          tNew.Stamp = 0.0
+          tNew.Count += tS.Count
         End If
-        sDec.Caller = sKey
-        sDec.Start = Date.Now
-        colTiming.Add(sDec, sKey)
+        tNew.Caller = sKey
+        tNew.Start = Date.Now
+        colTiming.Add(tNew, sKey)
         If TimingShowInStatusBar = True Then
           TimingLabel.Text = ""
         End If

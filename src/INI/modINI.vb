@@ -405,7 +405,7 @@ Public Module modINI
                 Next
             End If
             'Lese jetzt unsere Liste schnell durch und befülle die endgültige Liste
-            Dim sTmp As String = ""
+            Dim sSection As String = ""
             For i As Integer = 0 To ListOfStrings.Count - 1
                 ' Tabs are removed before the comment test. A tab-indented comment therefore
                 ' counts as a top-level comment, while one indented with spaces takes the current
@@ -414,7 +414,7 @@ Public Module modINI
                 If Trim(ListOfStrings(i)) <> String.Empty Then
                     If InStr(Trim(ListOfStrings(i)), ";") = 1 Or InStr(Trim(ListOfStrings(i)), "#") = 1 Then
                         Dim tmp As New tSections
-                        If sTmp = "" Then
+                        If sSection = "" Then
                             tmp.Section = "#"
                         End If
                         If InStr(ListOfStrings(i), ";") = 1 Then
@@ -422,7 +422,7 @@ Public Module modINI
                         ElseIf InStr(ListOfStrings(i), "#") = 1 Then
                             tmp.Section = "#"
                         Else
-                            tmp.Section = sTmp
+                            tmp.Section = sSection
                         End If
                         tmp.FileID = CInt(FileID)
                         tmp.Pairs.Key = ";"
@@ -432,10 +432,10 @@ Public Module modINI
                         sTmpToWorkOn = Trim(ListOfStrings(i))
                         sTmpToWorkOn = Replace(sTmpToWorkOn, "[", "")
                         sTmpToWorkOn = Replace(sTmpToWorkOn, "]", "")
-                        sTmp = sTmpToWorkOn
+                        sSection = sTmpToWorkOn
                     Else
                         Dim tmp As New tSections
-                        tmp.Section = sTmp
+                        tmp.Section = sSection
                         ' Only the first "=" splits key from value, and later parts are rejoined.
                         ' "a = b = c" gives key "a" and value "b=c". A non-empty line with no "="
                         ' fails on sParts(1) and ends the read.
